@@ -531,7 +531,7 @@ Public Class Form1
             Try
                 ' A network or server error counts as a "0" reply, so one failed request does not
                 ' stop polling.
-                currentMatch = New WebClient().DownloadString("https://brackets.example/http_getStream.aspx?id=" & bracketNumber & "&index=" & streamKey & Chr(frontend) & backend)
+                currentMatch = New WebClient().DownloadString(ConfigurationManager.AppSettings("BracketService") & "http_getStream.aspx?id=" & bracketNumber & "&index=" & streamKey & Chr(frontend) & backend)
             Catch
                 currentMatch = "0"
             End Try
