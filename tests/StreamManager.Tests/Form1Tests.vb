@@ -112,10 +112,12 @@ Public Class Form1Tests
         Dim form = OpenWithOverlays(folder)
         Dim cases = {({"abc", "+"}, "1"), ({"2.6", "+"}, "4"), ({"65500", "+"}, "65501"), ({"65501", "+"}, "65501"),
                      ({"xyz", "-"}, "-1"), ({"-65500", "-"}, "-65501"), ({"-70000", "-"}, "-65501")}
-        For Each c In cases
-            form.Score2.Text = c.Item1(0)
-            If c.Item1(1) = "+" Then form.Score2Up.PerformClick() Else form.Score2Down.PerformClick()
-            Assert.Equal(c.Item2, form.Score2.Text)
+        For Each score In {(form.Score1, form.Score1Up, form.Score1Down), (form.Score2, form.Score2Up, form.Score2Down)}
+            For Each c In cases
+                score.Item1.Text = c.Item1(0)
+                If c.Item1(1) = "+" Then score.Item2.PerformClick() Else score.Item3.PerformClick()
+                Assert.Equal(c.Item2, score.Item1.Text)
+            Next
         Next
         form.Close()
     End Sub

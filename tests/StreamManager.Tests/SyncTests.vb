@@ -28,7 +28,11 @@ Public Class BracketService
     ''' Puts a match on stream for the bracket, as the lines that GetStream reads.
     ''' </summary>
     Sub Show(id As String, seed1 As String, name1 As String, seed2 As String, name2 As String, rounds As String)
-        File.WriteAllLines(Path.Combine(Folder, id & ".txt"), {seed1, name1, seed2, name2, rounds})
+        ' The file is moved in whole, so the stand-in never serves it half written.
+        Dim bracket = Path.Combine(Folder, id & ".txt")
+        File.WriteAllLines(bracket & ".new", {seed1, name1, seed2, name2, rounds})
+        File.Delete(bracket)
+        File.Move(bracket & ".new", bracket)
     End Sub
 
     Sub Dispose() Implements IDisposable.Dispose
