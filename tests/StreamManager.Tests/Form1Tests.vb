@@ -66,8 +66,7 @@ Public Class Form1Tests
         Dim form = OpenWithOverlays(folder)
         TypeAndEnter(form.Player2, "Cid")
         Assert.Equal("Cid", Overlay(folder, "p2"))
-        form.Player1.Text = "Dee"
-        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.Player1, {New KeyPressEventArgs("e"c)})
+        TypeAndPress(form.Player1, "Dee", "e"c)
         Assert.Equal("", Overlay(folder, "p1"))
         form.Close()
     End Sub

@@ -36,9 +36,13 @@ Module Steps
         Return File.ReadAllText(Path.Combine(folder, key))
     End Function
 
-    Sub TypeAndEnter(box As TextBox, text As String)
+    Sub TypeAndPress(box As TextBox, text As String, key As Char)
         box.Text = text
-        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {New KeyPressEventArgs(ChrW(13))})
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {New KeyPressEventArgs(key)})
+    End Sub
+
+    Sub TypeAndEnter(box As TextBox, text As String)
+        TypeAndPress(box, text, ChrW(13))
     End Sub
 
     ''' <summary>
