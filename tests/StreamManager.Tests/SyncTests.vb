@@ -25,12 +25,13 @@ Public Class BracketService
     End Sub
 
     ''' <summary>
-    ''' Puts a match on stream for the bracket, as the lines that GetStream reads.
+    ''' Puts the lines that GetStream reads in the bracket's file: a match on stream (seed 1, name 1,
+    ''' seed 2, name 2, winnersRounds,currentRound) or -1.
     ''' </summary>
-    Sub Show(id As String, seed1 As String, name1 As String, seed2 As String, name2 As String, rounds As String)
+    Sub Show(id As String, ParamArray lines As String())
         ' The file is moved in whole, so the stand-in never serves it half written.
         Dim bracket = Path.Combine(Folder, id & ".txt")
-        File.WriteAllLines(bracket & ".new", {seed1, name1, seed2, name2, rounds})
+        File.WriteAllLines(bracket & ".new", lines)
         File.Delete(bracket)
         File.Move(bracket & ".new", bracket)
     End Sub
@@ -74,15 +75,16 @@ Public Class SyncTests
     Sub StartSyncWritesEachNewMatchWithTheLowerSeedAsP1()
         service.Show("101", 10, "Hal", 9, "Ivy", "4,3")
         Dim form = StartSync("101")
-        Assert.True(WaitFor(Function() Overlay(folder, "p1") = "Ivy"))
+        ' The score 2 file is the last that a new match writes.
+        Assert.True(WaitFor(Function() Overlay(folder, "score2Text") = "0"))
         Assert.Equal({"Ivy", "Hal", "Winner's Finals", "0", "0"},
                      {Overlay(folder, "p1"), Overlay(folder, "p2"), Overlay(folder, "position"), Overlay(folder, "score1Text"), Overlay(folder, "score2Text")})
         Assert.Equal({"Ivy", "Hal", "Winner's Finals", "0", "0"},
                      {form.Player1.Text, form.Player2.Text, form.BracketPosition.Text, form.Score1.Text, form.Score2.Text})
 
         service.Show("101", 1, "Jon", 8, "Kim", "4,-6")
-        Assert.True(WaitFor(Function() Overlay(folder, "p1") = "Jon"))
-        Assert.Equal({"Kim", "Loser's Finals"}, {Overlay(folder, "p2"), Overlay(folder, "position")})
+        Assert.True(WaitFor(Function() Overlay(folder, "position") = "Loser's Finals"))
+        Assert.Equal({"Jon", "Kim"}, {Overlay(folder, "p1"), Overlay(folder, "p2")})
         form.StopSync.PerformClick()
         form.Close()
     End Sub
@@ -103,7 +105,7 @@ Public Class SyncTests
         service.Show("103", 1, "Ned", 2, "Oda", "4,0")
         Dim form = StartSync("103")
         Assert.True(WaitFor(Function() Overlay(folder, "p1") = "Ned"))
-        File.WriteAllText(Path.Combine(service.Folder, "103.txt"), "-1")
+        service.Show("103", "-1")
         WaitFor(Function() False, 2)
         service.Show("103", 1, "Pam", 2, "Quy", "4,1")
         Assert.True(StillShows("Ned"))
