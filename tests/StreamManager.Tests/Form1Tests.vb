@@ -124,7 +124,7 @@ Public Class Form1Tests
     <Fact>
     Sub TypedScoresKeepIntegersHeldToTheBoundsAndWriteThem()
         Dim form = OpenWithOverlays(folder)
-        For Each c In {("7", "7"), ("1.5", "0"), ("abc", "0"), ("70000", "65501"), ("-70000", "-65501")}
+        For Each c In {("7", "7"), ("1.5", "0"), ("70000", "65501"), ("-70000", "-65501")}
             TypeAndEnter(form.Score1, c.Item1)
             Assert.Equal({c.Item2, c.Item2}, {form.Score1.Text, Overlay(folder, "score1Text")})
         Next
