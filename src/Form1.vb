@@ -502,12 +502,13 @@ Public Class Form1
 
     ''' <summary>
     ''' Polls the bracket service once per second and pushes each new match to the overlay files. It
-    ''' runs until a "-1" reply or until Stop Sync or Quit aborts it.
+    ''' runs until a "-1" reply or until Stop Sync or Quit aborts it. It runs on its own thread, so it
+    ''' reads and sets the form's boxes through Invoke.
     ''' </summary>
     Private Sub GetStream()
         ' This is read once, so a new Bracket ID takes effect only after Start Sync is pressed
         ' again.
-        Dim bracketNumber = BracketID.Text
+        Dim bracketNumber = Invoke(New Func(Of String)(Function() BracketID.Text))
         Dim priorMatch = ""
         Dim currentMatch, responseMatch, stream
         Dim backend = 0
@@ -571,8 +572,8 @@ Public Class Form1
                             End Try
                         End If
 
-                        Player1.Text = stream(1)
-                        Player2.Text = stream(3)
+                        Invoke(New MethodInvoker(Sub() Player1.Text = stream(1)))
+                        Invoke(New MethodInvoker(Sub() Player2.Text = stream(3)))
                     Else
                         If File.Exists(p1) Then
                             Try
@@ -593,8 +594,8 @@ Public Class Form1
                             Catch
                             End Try
                         End If
-                        Player1.Text = stream(3)
-                        Player2.Text = stream(1)
+                        Invoke(New MethodInvoker(Sub() Player1.Text = stream(3)))
+                        Invoke(New MethodInvoker(Sub() Player2.Text = stream(1)))
                     End If
 
 
@@ -625,7 +626,7 @@ Public Class Form1
                                 Catch
 
                                 End Try
-                                BracketPosition.Text = "Loser's Finals"
+                                Invoke(New MethodInvoker(Sub() BracketPosition.Text = "Loser's Finals"))
                             End If
 
                             If currentRound = ((amountTotalRoundsWinners - 1) * -2) + 1 And currentRound < 0 Then
@@ -634,7 +635,7 @@ Public Class Form1
                                 Catch
 
                                 End Try
-                                BracketPosition.Text = "Loser's Semis"
+                                Invoke(New MethodInvoker(Sub() BracketPosition.Text = "Loser's Semis"))
                             End If
 
                             If currentRound = ((amountTotalRoundsWinners - 1) * -2) + 2 And currentRound < 0 Then
@@ -643,7 +644,7 @@ Public Class Form1
                                 Catch
 
                                 End Try
-                                BracketPosition.Text = "Loser's Quarters"
+                                Invoke(New MethodInvoker(Sub() BracketPosition.Text = "Loser's Quarters"))
                             End If
 
                             If currentRound > ((amountTotalRoundsWinners - 1) * -2) + 2 And currentRound < 0 Then
@@ -654,7 +655,7 @@ Public Class Form1
                                 Catch
 
                                 End Try
-                                BracketPosition.Text = "Loser's " & Math.Abs(currentRound)
+                                Invoke(New MethodInvoker(Sub() BracketPosition.Text = "Loser's " & Math.Abs(currentRound)))
                             End If
 
                             If currentRound = amountTotalRoundsWinners + 1 Then
@@ -663,7 +664,7 @@ Public Class Form1
                                 Catch
 
                                 End Try
-                                BracketPosition.Text = "Grand Finals 2"
+                                Invoke(New MethodInvoker(Sub() BracketPosition.Text = "Grand Finals 2"))
                             End If
 
                             If currentRound = amountTotalRoundsWinners Then
@@ -672,7 +673,7 @@ Public Class Form1
                                 Catch
 
                                 End Try
-                                BracketPosition.Text = "Grand Finals"
+                                Invoke(New MethodInvoker(Sub() BracketPosition.Text = "Grand Finals"))
                             End If
 
                             If currentRound = amountTotalRoundsWinners - 1 Then
@@ -681,7 +682,7 @@ Public Class Form1
                                 Catch
 
                                 End Try
-                                BracketPosition.Text = "Winner's Finals"
+                                Invoke(New MethodInvoker(Sub() BracketPosition.Text = "Winner's Finals"))
                             End If
 
                             If currentRound = amountTotalRoundsWinners - 2 And currentRound > -1 Then
@@ -690,7 +691,7 @@ Public Class Form1
                                 Catch
 
                                 End Try
-                                BracketPosition.Text = "Winner's Semis"
+                                Invoke(New MethodInvoker(Sub() BracketPosition.Text = "Winner's Semis"))
                             End If
 
                             If currentRound = amountTotalRoundsWinners - 3 And currentRound > -1 Then
@@ -699,7 +700,7 @@ Public Class Form1
                                 Catch
 
                                 End Try
-                                BracketPosition.Text = "Winner's Quarters"
+                                Invoke(New MethodInvoker(Sub() BracketPosition.Text = "Winner's Quarters"))
                             End If
 
                             If currentRound < amountTotalRoundsWinners - 3 And currentRound > -1 Then
@@ -709,36 +710,36 @@ Public Class Form1
                                 Catch
 
                                 End Try
-                                BracketPosition.Text = "Winner's " & currentRound + 1
+                                Invoke(New MethodInvoker(Sub() BracketPosition.Text = "Winner's " & currentRound + 1))
                             End If
 
                             currentRoundPositive = currentRound
                         End If
 
-                        x.Close()
+                        If x IsNot Nothing Then x.Close()
 
                     End If
 
                     'reset score
                     Dim z = score1Text
                     ' Each new match starts both scores at 0, on screen and in the score files.
-                    Score1.Text = 0
+                    Invoke(New MethodInvoker(Sub() Score1.Text = 0))
                     Dim x1 As StreamWriter
                     If File.Exists(z) Then
                         Try
                             x1 = My.Computer.FileSystem.OpenTextFileWriter(z, False)
-                            x1.Write(CInt(Score1.Text))
+                            x1.Write(CInt(Invoke(New Func(Of String)(Function() Score1.Text))))
                             x1.Close()
                         Catch
                         End Try
                     End If
 
                     z = score2Text
-                    Score2.Text = 0
+                    Invoke(New MethodInvoker(Sub() Score2.Text = 0))
                     If File.Exists(z) Then
                         Try
                             x1 = My.Computer.FileSystem.OpenTextFileWriter(z, False)
-                            x1.Write(CInt(Score2.Text))
+                            x1.Write(CInt(Invoke(New Func(Of String)(Function() Score2.Text))))
                             x1.Close()
                         Catch
                         End Try

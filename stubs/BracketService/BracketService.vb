@@ -12,16 +12,21 @@ Module BracketService
         listener.Start()
         Do
             Dim context = listener.GetContext()
-            Dim bracket = Path.Combine(args(1), context.Request.QueryString("id") & ".txt")
-            Dim answer = "0"
-            If File.Exists(bracket) Then
-                ' Lines go out with CRLF breaks, since the client splits on vbNewLine.
-                answer = String.Join(vbCrLf, File.ReadAllLines(bracket))
-            End If
-            context.Response.ContentType = "text/plain; charset=utf-8"
-            Dim bytes = Text.Encoding.UTF8.GetBytes(answer)
-            context.Response.OutputStream.Write(bytes, 0, bytes.Length)
-            context.Response.Close()
+            Try
+                Dim bracket = Path.Combine(args(1), context.Request.QueryString("id") & ".txt")
+                Dim answer = "0"
+                If File.Exists(bracket) Then
+                    ' Lines go out with CRLF breaks, since the client splits on vbNewLine.
+                    answer = String.Join(vbCrLf, File.ReadAllLines(bracket))
+                End If
+                context.Response.ContentType = "text/plain; charset=utf-8"
+                Dim bytes = Text.Encoding.UTF8.GetBytes(answer)
+                context.Response.OutputStream.Write(bytes, 0, bytes.Length)
+                context.Response.Close()
+            Catch
+                ' A file moved away mid-read, or a client that hangs up mid-reply (Stop Sync aborts
+                ' its request), costs only that request.
+            End Try
         Loop
     End Sub
 End Module

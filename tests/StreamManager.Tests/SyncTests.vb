@@ -53,6 +53,8 @@ Public Class SyncTests
 
     Sub New(service As BracketService)
         Me.service = service
+        ' As under a debugger: a control touched from the sync thread throws.
+        Control.CheckForIllegalCrossThreadCalls = True
     End Sub
 
     Private Function StartSync(id As String) As Form1
@@ -92,6 +94,11 @@ Public Class SyncTests
     <Fact>
     Sub RoundsGetTheirLabels()
         Dim form = StartSync("102")
+        ' A locked position file loses only the label: the rest is written and polling goes on.
+        Using lock = File.Open(Path.Combine(folder, "position"), FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            service.Show("102", 1, "Kai", 2, "Lou", "4,1")
+            Assert.True(WaitFor(Function() Overlay(folder, "score2Text") = "0"))
+        End Using
         For Each c In {("0", "Winner's 1"), ("3", "Winner's Finals"), ("-2", "Loser's 2"), ("-6", "Loser's Finals"), ("4", "Grand Finals"), ("5", "Grand Finals 2")}
             service.Show("102", 1, "Lee", 2, "Max", "4," & c.Item1)
             Assert.True(WaitFor(Function() Overlay(folder, "position") = c.Item2), c.Item2)
