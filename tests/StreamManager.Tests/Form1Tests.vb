@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 1 to 8: the start, the overlay paths and the hand edits of names, scores and position.
+''' The start, the overlay paths and the hand edits of names, scores and position.
 ''' </summary>
 <Collection("data.txt")>
 Public Class Form1Tests

@@ -42,7 +42,7 @@ Public Class BracketService
 End Class
 
 ''' <summary>
-''' Jobs 9 to 11: Start Sync, Stop Sync and Quit, against the bracket service stand-in.
+''' Start Sync, Stop Sync and Quit, against the bracket service stand-in.
 ''' </summary>
 <Collection("data.txt")>
 Public Class SyncTests
