@@ -387,9 +387,9 @@ Public Class Form1
 
     End Sub
 
-    Private Sub Player1_KeyPress(sender As Object, e As EventArgs) Handles Player1.KeyPress
+    Private Sub Player1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Player1.KeyPress
         ' The file is updated only when Enter is pressed, not on every keystroke.
-        If DirectCast(e, KeyPressEventArgs).KeyChar = Chr(13) Then
+        If e.KeyChar = Chr(13) Then
             If File.Exists(p1) Then
                 Try
                     Dim x As StreamWriter
@@ -403,8 +403,8 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub Player2_KeyPress(sender As Object, e As EventArgs) Handles Player2.KeyPress
-        If DirectCast(e, KeyPressEventArgs).KeyChar = Chr(13) Then
+    Private Sub Player2_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Player2.KeyPress
+        If e.KeyChar = Chr(13) Then
             If File.Exists(p2) Then
                 Try
                     Dim x As StreamWriter
@@ -418,8 +418,8 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub Score1_KeyPress(sender As Object, e As EventArgs) Handles Score1.KeyPress
-        If DirectCast(e, KeyPressEventArgs).KeyChar = Chr(13) Then
+    Private Sub Score1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Score1.KeyPress
+        If e.KeyChar = Chr(13) Then
             Try
                 ' Integer.Parse rejects fractions, unlike CInt in the +/- buttons, so "1.5"
                 ' becomes 0 here.
@@ -454,8 +454,8 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub Score2_KeyPress(sender As Object, e As EventArgs) Handles Score2.KeyPress
-        If DirectCast(e, KeyPressEventArgs).KeyChar = Chr(13) Then
+    Private Sub Score2_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Score2.KeyPress
+        If e.KeyChar = Chr(13) Then
             Try
                 Score2.Text = Integer.Parse(Score2.Text)
             Catch
@@ -486,8 +486,8 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub BracketPosition_KeyPress(sender As Object, e As EventArgs) Handles BracketPosition.KeyPress
-        If DirectCast(e, KeyPressEventArgs).KeyChar = Chr(13) Then
+    Private Sub BracketPosition_KeyPress(sender As Object, e As KeyPressEventArgs) Handles BracketPosition.KeyPress
+        If e.KeyChar = Chr(13) Then
             If File.Exists(position) Then
                 Try
                     Dim x As StreamWriter
