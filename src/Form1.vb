@@ -223,7 +223,6 @@ Public Class Form1
     ''' 0, and fractions are rounded by CInt.
     ''' </summary>
     Private Sub Score1Down_Click(sender As Object, e As EventArgs) Handles Score1Down.Click
-        Dim x = score1Text
         Try
             Score1.Text = CInt(Score1.Text)
         Catch
@@ -240,10 +239,10 @@ Public Class Form1
 
         ' The score is written only when the target file already exists. Write errors are dropped
         ' so a locked file does not interrupt the operator.
-        If File.Exists(x) Then
+        If File.Exists(score1Text) Then
             Try
                 Dim a As StreamWriter
-                a = My.Computer.FileSystem.OpenTextFileWriter(x, False)
+                a = My.Computer.FileSystem.OpenTextFileWriter(score1Text, False)
                 a.Write(CInt(Score1.Text))
                 a.Close()
             Catch
@@ -252,7 +251,6 @@ Public Class Form1
     End Sub
 
     Private Sub Score1Up_Click(sender As Object, e As EventArgs) Handles Score1Up.Click
-        Dim x = score1Text
         Try
             Score1.Text = CInt(Score1.Text)
         Catch
@@ -266,10 +264,10 @@ Public Class Form1
             Score1.Text = CInt(Score1.Text) + 1
         End If
 
-        If File.Exists(x) Then
+        If File.Exists(score1Text) Then
             Try
                 Dim a As StreamWriter
-                a = My.Computer.FileSystem.OpenTextFileWriter(x, False)
+                a = My.Computer.FileSystem.OpenTextFileWriter(score1Text, False)
                 a.Write(CInt(Score1.Text))
                 a.Close()
             Catch
@@ -278,7 +276,6 @@ Public Class Form1
     End Sub
 
     Private Sub Score2Down_Click(sender As Object, e As EventArgs) Handles Score2Down.Click
-        Dim x = score2Text
         Try
             Score2.Text = CInt(Score2.Text)
         Catch
@@ -291,10 +288,10 @@ Public Class Form1
             Score2.Text = CInt(Score2.Text) - 1
         End If
 
-        If File.Exists(x) Then
+        If File.Exists(score2Text) Then
             Try
                 Dim a As StreamWriter
-                a = My.Computer.FileSystem.OpenTextFileWriter(x, False)
+                a = My.Computer.FileSystem.OpenTextFileWriter(score2Text, False)
                 a.Write(CInt(Score2.Text))
                 a.Close()
             Catch
@@ -303,7 +300,6 @@ Public Class Form1
     End Sub
 
     Private Sub Score2Up_Click(sender As Object, e As EventArgs) Handles Score2Up.Click
-        Dim x = score2Text
         Try
             Score2.Text = CInt(Score2.Text)
         Catch
@@ -316,11 +312,11 @@ Public Class Form1
             Score2.Text = CInt(Score2.Text) + 1
         End If
 
-        If File.Exists(x) Then
+        If File.Exists(score2Text) Then
 
             Try
                 Dim a As StreamWriter
-                a = My.Computer.FileSystem.OpenTextFileWriter(x, False)
+                a = My.Computer.FileSystem.OpenTextFileWriter(score2Text, False)
                 a.Write(CInt(Score2.Text))
                 a.Close()
             Catch
@@ -332,24 +328,22 @@ Public Class Form1
     ''' Sets both scores to 0 and writes them to any score files that exist.
     ''' </summary>
     Private Sub Reset_Click(sender As Object, e As EventArgs) Handles Reset.Click
-        Dim x = score1Text
         Score1.Text = 0
-        If File.Exists(x) Then
+        If File.Exists(score1Text) Then
             Try
                 Dim a As StreamWriter
-                a = My.Computer.FileSystem.OpenTextFileWriter(x, False)
+                a = My.Computer.FileSystem.OpenTextFileWriter(score1Text, False)
                 a.Write(CInt(Score1.Text))
                 a.Close()
             Catch
             End Try
         End If
 
-        x = score2Text
         Score2.Text = 0
-        If File.Exists(x) Then
+        If File.Exists(score2Text) Then
             Try
                 Dim a As StreamWriter
-                a = My.Computer.FileSystem.OpenTextFileWriter(x, False)
+                a = My.Computer.FileSystem.OpenTextFileWriter(score2Text, False)
                 a.Write(CInt(Score2.Text))
                 a.Close()
             Catch
@@ -721,24 +715,22 @@ Public Class Form1
                     End If
 
                     'reset score
-                    Dim z = score1Text
                     ' Each new match starts both scores at 0, on screen and in the score files.
                     Invoke(New MethodInvoker(Sub() Score1.Text = 0))
                     Dim x1 As StreamWriter
-                    If File.Exists(z) Then
+                    If File.Exists(score1Text) Then
                         Try
-                            x1 = My.Computer.FileSystem.OpenTextFileWriter(z, False)
+                            x1 = My.Computer.FileSystem.OpenTextFileWriter(score1Text, False)
                             x1.Write(CInt(Invoke(New Func(Of String)(Function() Score1.Text))))
                             x1.Close()
                         Catch
                         End Try
                     End If
 
-                    z = score2Text
                     Invoke(New MethodInvoker(Sub() Score2.Text = 0))
-                    If File.Exists(z) Then
+                    If File.Exists(score2Text) Then
                         Try
-                            x1 = My.Computer.FileSystem.OpenTextFileWriter(z, False)
+                            x1 = My.Computer.FileSystem.OpenTextFileWriter(score2Text, False)
                             x1.Write(CInt(Invoke(New Func(Of String)(Function() Score2.Text))))
                             x1.Close()
                         Catch
